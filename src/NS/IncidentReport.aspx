@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="IncidentReport.aspx.vb" Inherits="NS_IncidentReport" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="IncidentReport.aspx.vb" Inherits="NS_IncidentReport" %>
 
 <!DOCTYPE html>
 
