@@ -17,11 +17,7 @@
 </head>
 <body>
     <form id="formnew" runat="server">
-        <input id="hdnadmitdate" type="hidden" runat="server" />
-        <input id="hdnuinslno" type="hidden" runat="server" />
-        <input id="hidAtteDoctor" type="hidden" runat="server" />
-        <input id="hidRegDoctor" type="hidden" runat="server" />
-        <input id="hidDoctor" type="hidden" runat="server" />
+        <asp:ScriptManager ID="ScriptManager1" runat="server"></asp:ScriptManager>
 
         <div>
 
@@ -41,10 +37,10 @@
                         data-menuid="INCIDENT">
                         <asp:UpdatePanel ID="updatepanel2" runat="server">
                             <ContentTemplate>
-                                <asp:ScriptManager ID="ScriptManager1" runat="server"></asp:ScriptManager>
 
                                 <input type="hidden" id="hdnValidDates" runat="server" />
 
+                                <table border="0" cellpadding="2" cellspacing="1"><tbody><tr><td>
                                             <b>Date of Incident</b>
                                         </td>
                                         <td>
@@ -238,6 +234,11 @@
         <div style="text-align: center">
             <asp:UpdatePanel ID="UpdatePanel4" runat="server">
                 <ContentTemplate>
+                    <input id="hdnadmitdate" type="hidden" runat="server" />
+                    <input id="hdnuinslno" type="hidden" runat="server" />
+                    <input id="hidAtteDoctor" type="hidden" runat="server" />
+                    <input id="hidRegDoctor" type="hidden" runat="server" />
+                    <input id="hidDoctor" type="hidden" runat="server" />
                     <asp:Button ID="btnNew" runat="server" class="NewButton" Text="New"
                         Style="margin-left: 5px; width: 100px; margin-bottom: 2px;" UseSubmitBehavior="false" />
                     <asp:Button ID="btnPrint" runat="server" class="NewButton" Text="Print"
