@@ -1,3 +1,4 @@
+Imports System.Net.Http
 Imports System.Text.RegularExpressions
 
 ' The page's jobs, through the host, as a signed-in user's browser posts them.
@@ -151,6 +152,16 @@ Public Class IncidentReportTests
         b.Get(Browser.PAGE)
         Assert.Equal(shown, b.Html.Contains(">Remarks</a>"))
         Assert.Equal(shown, b.Html.Contains("id=""txtar_comment"""))
+    End Sub
+
+    <Fact>
+    Public Sub DoctorLookupFindsPartOfAName()
+        Using client As New HttpClient
+            Dim lookup = Function(name As String) client.PostAsync(Browser.BaseUrl & Browser.PAGE & "/GetDoctors",
+                New StringContent("{""name"":""" & name & """}", Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result
+            Assert.Contains("{""code"":""D004"",""name"":""Dr. Meera Pillai""}", lookup("eera"))
+            Assert.Equal("{""d"":[]}", lookup("Nobody"))
+        End Using
     End Sub
 
 End Class

@@ -241,7 +241,7 @@
                     <input id="hidDoctor" type="hidden" runat="server" />
                     <asp:Button ID="btnNew" runat="server" class="NewButton" Text="New"
                         Style="margin-left: 5px; width: 100px; margin-bottom: 2px;" UseSubmitBehavior="false" />
-                    <asp:Button ID="btnPrint" runat="server" class="NewButton" Text="Print"
+                    <asp:Button ID="btnPrint" runat="server" class="NewButton" Text="Print" OnClientClick="window.print(); return false;"
                         Style="margin-left: 5px; width: 100px; margin-bottom: 2px;" UseSubmitBehavior="false" />
                     <input id="btnSearch" type="button" accesskey="R" value="Search[Alt + R]" class="NewButton"
                         title="Search" style="margin-left: 5px; width: 100px; margin-bottom: 2px;" />

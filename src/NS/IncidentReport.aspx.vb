@@ -279,6 +279,13 @@ Partial Class NS_IncidentReport
         End Try
     End Function
 
+    ' The doctors of the doctor master whose name holds that text, for the Doctor, Registrar and Physician boxes.
+    <System.Web.Services.WebMethod()> _
+    Public Shared Function GetDoctors(ByVal name As String) As Object
+        Dim objBLL As New Cylaza.Mediware.CAS.Domain.UnusualIncidentBLL
+        Return (From row As DataRow In objBLL.GetDoctors(name).Rows Select New With {.code = row("do_code"), .name = row("do_name")}).ToArray()
+    End Function
+
     Private Sub Clear()
 
         txt_Dateofincdent.Value = ""
