@@ -43,7 +43,7 @@ Public Class Browser
                 fields(pair.Key) = pair.Value
             Next
         End If
-        If Attribute(Regex.Match(Html, "<input\b[^>]*\bid=""" & button & """[^>]*>").Value, "type") = "submit" Then
+        If Attribute(InputTag(button), "type") = "submit" Then
             fields(button) = "x"
         Else
             fields("__EVENTTARGET") = button
@@ -64,11 +64,15 @@ Public Class Browser
     Public Function Value(ByVal id As String) As String
         Dim area As Match = Regex.Match(Html, "<textarea\b[^>]*\bid=""" & id & """[^>]*>(.*?)</textarea>", RegexOptions.Singleline)
         If area.Success Then Return WebUtility.HtmlDecode(area.Groups(1).Value)
-        Return Attribute(Regex.Match(Html, "<input\b[^>]*\bid=""" & id & """[^>]*>").Value, "value")
+        Return Attribute(InputTag(id), "value")
     End Function
 
     Public Function IsDisabled(ByVal id As String) As Boolean
-        Return Attribute(Regex.Match(Html, "<input\b[^>]*\bid=""" & id & """[^>]*>").Value, "disabled") <> ""
+        Return Attribute(InputTag(id), "disabled") <> ""
+    End Function
+
+    Private Function InputTag(ByVal id As String) As String
+        Return Regex.Match(Html, "<input\b[^>]*\bid=""" & id & """[^>]*>").Value
     End Function
 
     Private Shared Function Attribute(ByVal tag As String, ByVal name As String) As String
