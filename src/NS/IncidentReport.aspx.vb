@@ -235,6 +235,7 @@ Partial Class NS_IncidentReport
                 End If
                 objGen.RunScript(Me, " $('#divBillSearh').css('display','none');", False)
             Else
+                hdnuinslno.Value = ""
                 objGen.RunScript(Me, "ShowError('Warning', 'Report id not valid');", True)
             End If
             If hdnuinslno.Value <> "" Then
