@@ -163,6 +163,9 @@ Partial Class NS_IncidentReport
         Catch ex As Exception
             objGen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & _
                         " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            rptReports.DataSource = Nothing
+            rptReports.DataBind()
+            RunScript("ShowError('Error','Failed to search Unusual incident reports');")
         End Try
     End Sub
 
