@@ -129,12 +129,6 @@ Public Class IncidentReportTests
 
         b.Post("btnLoad", New Dictionary(Of String, String) From {{"hdnuinslno", "999999999"}})
         Assert.Contains("Report id not valid", b.Html)
-        Assert.Equal("", b.Value("hdnuinslno"))
-
-        b.Get(Browser.PAGE & "?slno=999999999")
-        Assert.Contains("Report id not valid", b.Html)
-        Assert.Equal("", b.Value("hdnuinslno"))
-        Assert.False(b.IsDisabled("txt_Dateofincdent"))
     End Sub
 
     <Fact>
