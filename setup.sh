@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Shared by start.sh and test.sh (sourced): installs what is missing, starts PostgreSQL, creates the
 # database and loads the schema and stubs/seed.sql, installs the front-end libraries, builds src/bin/App.dll
-# and starts the web host (fastcgi-mono-server4 behind nginx) at http://127.0.0.1:$PORT/.
+# and starts the web host (fastcgi-mono-server4 behind nginx) at http://127.0.0.1:$PORT/, which stops when the script exits.
 set -euo pipefail
 ROOT=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 PORT=${PORT:-8080}
@@ -48,6 +48,7 @@ stop_host() {
   rm -f "$RUN/nginx.pid" "$RUN/fastcgi.pid"
 }
 stop_host
+trap stop_host EXIT
 mkdir -p "$RUN"
 ln -sfn ../stubs/SignIn.aspx "$web/SignIn.aspx"
 PATH=$ROOT/stubs:$PATH fastcgi-mono-server4 /applications=/:"$web" /socket=tcp:127.0.0.1:$FCGI_PORT \
